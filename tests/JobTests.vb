@@ -116,11 +116,17 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub DeviceManager_RunsMmcWithTheRegistryName_AndShowsItsFailure()
+    Public Sub DeviceManager_RunsMmcWithTheRegistryName()
         Dim f As frmMain = OpenMain()
-        Assert.Equal("devmgmt.msc", GetClassInfoFromClassID.GetClassApplicationName("{d6277990-4c6a-11cf-8d87-00aa0060f5bf}"))
-        ' mmc.exe is not on this machine, so the failure's message shows.
-        Assert.NotNull(Answer(DialogResult.OK, Sub() f.biDeviceManager.PerformClick()))
+        Dim strLog As String = IO.Path.GetTempFileName
+        Environment.SetEnvironmentVariable("MMC_STANDIN_LOG", strLog)
+        ' No error box, and the mmc.exe stand-in on PATH is asked to open devmgmt.msc.
+        Assert.Null(Answer(DialogResult.OK, Sub() f.biDeviceManager.PerformClick()))
+        Dim dtEnd As Date = Now.AddSeconds(10)
+        Do While New IO.FileInfo(strLog).Length = 0 AndAlso Now < dtEnd
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.Equal("devmgmt.msc", IO.File.ReadAllText(strLog).Trim)
     End Sub
 
     <Fact>

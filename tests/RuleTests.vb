@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The rules that the jobs rest on: the check cascade, uninstall's error paths, property values,
-''' and the language file.
+''' the language file, and the Device Manager's failure.
 ''' </summary>
 Public Class RuleTests
     Implements IDisposable
@@ -70,6 +70,18 @@ Public Class RuleTests
         Assert.Equal("unchanged", strText)
         MultiLanguage.StringUpdateLangText(strText, 86)
         Assert.Equal("Refresh", strText)
+    End Sub
+
+    <Fact>
+    Public Sub DeviceManager_WithoutMmc_ShowsTheFailure()
+        Dim f As frmMain = OpenMain()
+        Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", "/usr/bin:/bin")
+        Try
+            Assert.NotNull(Answer(DialogResult.OK, Sub() f.biDeviceManager.PerformClick()))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", strPath)
+        End Try
     End Sub
 
 End Class
