@@ -130,6 +130,11 @@ Namespace DevComponents.DotNetBar
                 MyBase.Control.Controls.Add(value)
             End Set
         End Property
+
+        ' Mono's host disposes its control from the finalizer too; only a real Dispose may.
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     Public Class ContextMenuBar
