@@ -371,11 +371,12 @@ Public Class frmMain
 
         ' While Load runs, setting SelectedIndex must not trigger a second refresh, since Load
         ' calls btiRefresh_Click itself. Later changes rebuild the tree and then reapply the
-        ' current Expand All and Check All toggle states to the new nodes.
+        ' current Expand All and Check All toggle states to the new nodes; Check All only where
+        ' it is enabled, so not in the Present view.
         If initFinished Then
             Call btiRefresh_Click(Nothing, Nothing)
             Call btiExpandAll_Click(Nothing, Nothing)
-            Call btiCheckAll_Click(Nothing, Nothing)
+            If biCheckAll.Enabled Then Call btiCheckAll_Click(Nothing, Nothing)
         End If
     End Sub
 
@@ -689,7 +690,7 @@ Public Class frmMain
                     strText = GetText(696)
                 Case "DEVPKEY_Device_IConstraintPackages"
                     strText = GetText(697)
-                Case "DEVPKEY_Device_DriverProblemDesc "
+                Case "DEVPKEY_Device_DriverProblemDesc"
                     strText = GetText(673)
                 Case "DEVPKEY_Device_ContainerID"
                     strText = GetText(657)
@@ -903,7 +904,7 @@ Public Class frmMain
                     strText = GetText(897)
                 Case "PKEY_Devices_CategoryGroupDesc"
                     strText = GetText(898)
-                Case "DEVPKEY_DeviceClass_LowerFilters, DEVPKEY_DeviceClass_UpperFilters"
+                Case "DEVPKEY_DeviceClass_LowerFilters", "DEVPKEY_DeviceClass_UpperFilters"
                     strText = GetText(1909)
             End Select
         End If

@@ -75,8 +75,12 @@ Public Class JobTests
         Assert.All(Devices(f), Sub(n) Assert.False(n.Checked))
         Assert.False(f.biUninstall.Enabled)
 
+        ' Check All stays toggled on, but the Present view, where it is disabled, checks nothing.
+        f.biCheckAll.PerformClick()
         f.cbiShowType.SelectedIndex = 2
         Assert.False(f.biCheckAll.Enabled)
+        Assert.All(Devices(f), Sub(n) Assert.False(n.Checked))
+        Assert.False(f.biUninstall.Enabled)
     End Sub
 
     <Fact>
