@@ -214,7 +214,7 @@ Public Class frmMain
 
         ' The Uninstall and Check All buttons depend on the new tree and view, so they are updated
         ' after the rebuild.
-        Call SetButtonStaus()
+        Call SetButtonStatus()
         ' The status shows the view name, then the number of device nodes from NodeCounts.
         liStatus.Text = cbiShowType.Text & "嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮" & NodeCounts()
         Call FormSetting.WaitCursor(False, Me, Nothing)
@@ -342,7 +342,7 @@ Public Class frmMain
 
             liStatus.Text = cbiShowType.Text & "嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮嘮㽮" & NodeCounts()
 
-            Call SetButtonStaus()
+            Call SetButtonStatus()
             Call FormSetting.WaitCursor(False, Me, Nothing)
         End If
     End Sub
@@ -358,7 +358,7 @@ Public Class frmMain
         End Try
     End Sub
 
-    Private Sub biUSBStoragHistory_Click(sender As Object, e As EventArgs) Handles biUSBStorageHistory.Click
+    Private Sub biUSBStorageHistory_Click(sender As Object, e As EventArgs) Handles biUSBStorageHistory.Click
         Dim objfrmUSBStorageHistory As New frmUSBStorageHistory
         objfrmUSBStorageHistory.Show()
     End Sub
@@ -415,7 +415,7 @@ Public Class frmMain
             Dim devInst As Integer = CType(objNode.Tag, SP_DEVINFO_DATA).devInst
             For Each objPropertyKeyInfo In GetProperty.GetSupportedDeviceProperties(devInst)
 
-                Dim Text As String = GetTanslateText(objPropertyKeyInfo.Name)
+                Dim Text As String = GetTranslateText(objPropertyKeyInfo.Name)
                 ' Entries whose display name is a GUID are skipped.
                 If MyClsRegex.IsGUID(Text) Then
                     Continue For
@@ -432,7 +432,7 @@ Public Class frmMain
             Dim guClass As System.Guid = CType(objNode.Tag, SP_DEVINFO_DATA).classGuid
             For Each objPropertyKeyInfo In GetProperty.GetSupportedClassProperties(guClass)
 
-                Dim Text As String = GetTanslateText(objPropertyKeyInfo.Name)
+                Dim Text As String = GetTranslateText(objPropertyKeyInfo.Name)
                 If MyClsRegex.IsGUID(Text) Then
                     Continue For
                 End If
@@ -466,14 +466,14 @@ Public Class frmMain
 
         End If
 
-        Call SetButtonStaus()
+        Call SetButtonStatus()
     End Sub
 
     ''' <summary>
     ''' Uninstall is enabled only while at least one visible node is checked. Check All is disabled
     ''' in the Present view.
     ''' </summary>
-    Private Sub SetButtonStaus()
+    Private Sub SetButtonStatus()
         If SetAdvTree.GetCheckedVisibleNodeCount(atHiddenDevice.Nodes) = 0 Then
             biUninstall.Enabled = False
         Else
@@ -571,7 +571,7 @@ Public Class frmMain
     ''' Traditional Chinese. The match is exact, so a name must equal its Case text to be
     ''' translated.
     ''' </summary>
-    Private Function GetTanslateText(Text As String) As String
+    Private Function GetTranslateText(Text As String) As String
         Dim strText As String = ""
 
         If W10MPCL.MultiLanguage.CurrentLanguage <> W10MPCL.MultiLanguage.LanguageType.繁體中文.ToString Then
