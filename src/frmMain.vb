@@ -161,8 +161,7 @@ Public Class frmMain
     Private Sub GetDevices(ByVal ShowType As ListDevices.PresentDevices)
         Call FormSetting.WaitCursor(True, Me, Nothing)
 
-        Dim objGetAllDevices As New List(Of ListDevices.SystemDevices)
-        objGetAllDevices = ListDevices.GetAllDevices(ShowType)
+        Dim objGetAllDevices As List(Of ListDevices.SystemDevices) = ListDevices.GetAllDevices(ShowType)
 
         ' The tree is cleared before filling, so a refresh never duplicates nodes.
         atHiddenDevice.Nodes.Clear()
@@ -499,7 +498,7 @@ Public Class frmMain
     Private Sub SetParentNodeCheckedState(ParentNode As DevComponents.AdvTree.Node)
         Dim intCheck As Integer
         For Each objNode As DevComponents.AdvTree.Node In ParentNode.Nodes
-            If objNode.CheckBoxVisible AndAlso objNode.Checked = True Then intCheck += 1
+            If objNode.CheckBoxVisible AndAlso objNode.Checked Then intCheck += 1
         Next
 
         '集合內有顯示的節點都被勾選時
@@ -917,10 +916,9 @@ Public Class frmMain
 
     End Function
 
-    Private Function GetText(ByVal ID As String) As String
-        ' Reads a string resource by numeric ID from shell32.dll in the system directory. The ID
-        ' text must convert to an Integer.
-        Return GetResourceStringFromFile.GetResourceFromStringID(Environment.SystemDirectory & "\shell32.dll", CInt(ID), "")
+    Private Function GetText(ByVal ID As Integer) As String
+        ' Reads a string resource by numeric ID from shell32.dll in the system directory.
+        Return GetResourceStringFromFile.GetResourceFromStringID(Environment.SystemDirectory & "\shell32.dll", ID, "")
     End Function
 
 End Class
